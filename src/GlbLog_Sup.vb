@@ -141,7 +141,7 @@ Public Class GlbLog_Sup
             arr(i + 1) = arg(i)
         Next i
 
-        RtxArr(arr())
+        RtxArr(arr)
         Erase arr
     End Sub
 
