@@ -104,7 +104,7 @@ Namespace Windows.Forms
             Controls.Add(where)
         End Sub
 
-        Friend Sub Show(ByVal cell As IRange)
+        Friend Overloads Sub Show(ByVal cell As IRange)
             where.Text = cell.Address.Replace("$", "")
             content.Text = cell.Formula
         End Sub

@@ -269,7 +269,7 @@ Public Class IWorksheetWindowInfo
         End Get
         Set(ByVal value As Integer)
             zoomValue = value
-            sheet.SetZoom(value, 100)
+            sheet.SetZoom(value)
         End Set
     End Property
 
