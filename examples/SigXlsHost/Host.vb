@@ -52,8 +52,12 @@ Public Class HostCbk
         nfi = Text.RegularExpressions.Regex.Replace(CStr(vop), "^\[\w+\] ", "")
     End Sub
 
-    ''' <summary>fic: where name nfi is saved under tdi (EMP or MAT); exi = 1 when that file exists.</summary>
+    ''' <summary>fic: where name nfi is saved under tdi (EMP or MAT), "" for no name; exi = 1 when that file exists.</summary>
     Public Sub Cbk_Fic_RegFic(ByVal tdi As Object, ByVal nfi As Object, ByRef fic As Object, ByRef exi As Object)
+        If Trim(nfi) = "" Then
+            fic = ""
+            Return
+        End If
         fic = IO.Path.Combine(dir, CStr(tdi), nfi & ".xls")
         exi = If(IO.File.Exists(fic), 1, 0)
     End Sub

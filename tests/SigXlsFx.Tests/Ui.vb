@@ -80,7 +80,8 @@ Friend Class Win
     Public ReadOnly Api As New SigXlsFx.AppApi
     Public ReadOnly Ver As New SigXlsFx.SigXls_Ver
 
-    Public Sub New()
+    Public Sub New(Optional ByVal prepare As Action(Of String) = Nothing)
+        If prepare IsNot Nothing Then prepare(Dir)
         Api.RegObCbk(New SigXlsHost.HostCbk(Dir))
         Ver.RegObApi(Api)
         Ver.FxIni()
