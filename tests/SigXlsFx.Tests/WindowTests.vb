@@ -160,4 +160,140 @@ Public Class WindowTests
                 Assert.Equal(" Não há ficheiro !", last.Status)
             End Sub)
     End Sub
+
+    ''' <summary>Waits for cups-pdf (the "PDFCreator" printer) to write one more PDF file than count.</summary>
+    Private Shared Function PdfsAfter(ByVal count As Integer) As Integer
+        Dim dir As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        For i = 1 To 300
+            Dim n As Integer = If(IO.Directory.Exists(dir), IO.Directory.GetFiles(dir, "*.pdf").Length, 0)
+            If n > count OrElse count < 0 Then Return n
+            Threading.Thread.Sleep(100)
+        Next
+        Return count
+    End Function
+
+    <Fact>
+    Public Sub W8_Visualizar_previews_and_Imprimir_prints_the_sheet_or_the_workbook()
+        Sta(Sub()
+                Dim w As New Win, pdfs As Integer = PdfsAfter(-1)
+                For Each onlyOne As Boolean In {True, False}
+                    w.Ver.ckbOnlOne.Checked = onlyOne
+                    Using d As New Dialogs(Reply(DialogResult.Cancel))
+                        Press(w.Ver.cmPrintPre)
+                        Assert.Single(d.Titles)
+                    End Using
+                    Using d As New Dialogs(Reply(DialogResult.OK))
+                        Press(w.Ver.cmPrint)
+                        Assert.Single(d.Titles)
+                    End Using
+                    Dim n As Integer = PdfsAfter(pdfs)
+                    Assert.Equal(pdfs + 1, n)
+                    pdfs = n
+                Next
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub W15_Guardar_como_pdf_prints_to_PDFCreator()
+        Sta(Sub()
+                Dim w As New Win, pdfs As Integer = PdfsAfter(-1)
+                w.Ver.Chk_pdf.Checked = True
+                Using d As New Dialogs()
+                    Press(w.Ver.cmReg)
+                    Assert.Empty(d.Titles)
+                End Using
+                Assert.Equal(pdfs + 1, PdfsAfter(pdfs))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub W9_W10_zoom_headings_and_gridlines_follow_their_controls()
+        Sta(Sub()
+                Dim w As New Win
+                w.Ver.TrbZoom.Value = 150
+                w.Ver.TrbZoom.GetType().GetMethod("OnScroll", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(w.Ver.TrbZoom, {EventArgs.Empty})
+                Assert.Equal({"150%", "150"}, {w.Ver.lbZoom.Text, w.Ver.xlsVis.ActiveWorksheetWindowInfo.Zoom.ToString})
+                Dim tabs As TabControl = w.Ver.xlsVis.Controls.OfType(Of TabControl).First()
+                tabs.SelectedIndex = 1
+                Application.DoEvents()
+                Assert.Equal({"Resumo", "100%", "100"}, {w.Ver.xlsVis.ActiveSheet.Name, w.Ver.lbZoom.Text, w.Ver.TrbZoom.Value.ToString})
+                Dim sheets = w.Ver.xlsVis.ActiveWorkbook.Worksheets
+                Assert.Equal("True False", String.Join(" ", sheets(1).WindowInfo.DisplayHeadings, sheets(3).WindowInfo.DisplayGridlines))
+                Press(w.Ver.ckbHead)
+                Press(w.Ver.ckbGread)
+                Assert.Equal("False True True True", String.Join(" ", sheets(1).WindowInfo.DisplayHeadings, sheets(3).WindowInfo.DisplayGridlines, sheets(0).WindowInfo.DisplayHeadings, sheets(2).WindowInfo.DisplayGridlines))
+                Assert.Equal({False, True}, {w.Grid.RowHeadersVisible, w.Grid.CellBorderStyle = DataGridViewCellBorderStyle.Single})
+                Assert.Equal("Resumo", w.Ver.xlsVis.ActiveSheet.Name)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub W12_rows_and_columns_are_inserted_and_deleted_at_the_active_cell()
+        Sta(Sub()
+                Dim w As New Win
+                w.Pick(2, 1)
+                Press(w.Ver.cmLinMai)
+                Assert.Equal({"Caixa", Nothing, "Bancos", "350"}, {w.Cell(1, 1, 0).Value, w.Cell(1, 2, 0).Value, w.Cell(1, 3, 0).Value, w.Cell(1, 4, 1).Formula})
+                Press(w.Ver.cmLinMen)
+                Assert.Equal({"Bancos", "350"}, {w.Cell(1, 2, 0).Value, w.Cell(1, 3, 1).Formula})
+                w.Pick(0, 0)
+                Press(w.Ver.cmColMai)
+                Assert.Equal({Nothing, "Conta", "Valor", Nothing, "Caixa"}, {w.Cell(1, 0, 0).Value, w.Cell(1, 0, 1).Value, w.Cell(1, 0, 2).Value, w.Cell(1, 1, 0).Value, w.Cell(1, 1, 1).Value})
+                Press(w.Ver.cmColMen)
+                Assert.Equal({"Conta", "Valor", "Caixa"}, {w.Cell(1, 0, 0).Value, w.Cell(1, 0, 1).Value, w.Cell(1, 1, 0).Value})
+            End Sub)
+    End Sub
+
+    ''' <summary>The window's workbook saved as .xls by SupCmp_Spg, and read back.</summary>
+    Private Shared Function Saved(ByVal w As Win, ByVal file As String) As NPOI.SS.UserModel.IWorkbook
+        Dim spg As New SigXlsFx.SupCmp_Spg, ok As Object = 0
+        spg.RegObVer(w.Ver.xlsVis)
+        spg.FicRegExe("XLS", file, ok)
+        Assert.Equal(1, ok)
+        Using fs As New IO.FileStream(file, IO.FileMode.Open)
+            Return New NPOI.HSSF.UserModel.HSSFWorkbook(fs)
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub W13_borders_and_fill_are_set_removed_and_saved()
+        Sta(Sub()
+                Dim w As New Win, file As String = IO.Path.Combine(w.Dir, "cores.xls")
+                w.Pick(3, 1)
+                w.Ver.ColorBox.SelectedIndex = 3
+                Press(w.Ver.cmColorLin)
+                Press(w.Ver.CmColorCel)
+                Saved(w, file).Close()
+                Dim cell As SpreadsheetGear.IRange = SpreadsheetGear.Factory.GetWorkbook(file).Worksheets(1).Cells(3, 1)
+                Assert.Equal(SpreadsheetGear.LineStyle.Double, cell.Borders.LineStyle)
+                Assert.Equal(SpreadsheetGear.Colors.Red, cell.Borders.Color)
+                Assert.Equal(SpreadsheetGear.Colors.Red, cell.Interior.Color)
+                Press(w.Ver.cmLinWithCol)
+                Press(w.Ver.cmCelWithCol)
+                Assert.Equal(SpreadsheetGear.LineStyle.None, w.Cell(1, 3, 1).Borders.LineStyle)
+                Assert.Equal(New SpreadsheetGear.Color, w.Cell(1, 3, 1).Interior.Color)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub W14_merge_unmerge_undo_and_redo()
+        Sta(Sub()
+                Dim w As New Win
+                w.Pick(1, 0)
+                w.Grid(1, 2).Selected = True
+                w.Grid.GetType().GetMethod("OnSelectionChanged", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(w.Grid, {EventArgs.Empty})
+                Assert.Equal("$A$2:$B$3", w.Ver.xlsVis.RangeSelection.Address)
+                Press(w.Ver.cmMerge)
+                Assert.Equal("A2:B3", Saved(w, IO.Path.Combine(w.Dir, "m.xls")).GetSheetAt(1).GetMergedRegion(0).FormatAsString())
+                Press(w.Ver.cmUnMerge)
+                Assert.Equal(0, Saved(w, IO.Path.Combine(w.Dir, "u.xls")).GetSheetAt(1).NumMergedRegions)
+                Type(w, 3, 1, "9")
+                Press(w.Ver.cmUndo)
+                Assert.Equal(350.0, w.Cell(1, 3, 1).Value)
+                Press(w.Ver.cmRedo)
+                Assert.Equal(9.0, w.Cell(1, 3, 1).Value)
+                Press(w.Ver.cmRedo)
+                Assert.Equal(9.0, w.Cell(1, 3, 1).Value)
+            End Sub)
+    End Sub
 End Class
