@@ -201,7 +201,6 @@ Public Class SupCmp_Spg
         Dim ccu As Long
         If VarType(wks) = vbString Then
             Call WksNomIdx(wks, num)
-            num = 1
         Else
             Call NumCnv(wks, num, 0)
         End If

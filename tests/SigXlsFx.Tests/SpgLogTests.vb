@@ -52,6 +52,8 @@ Public Class SpgLogTests
         Dim c1 As Object = 0, l1 As Object = 0, c2 As Object = 0, l2 As Object = 0
         spg.WksZonUsa(2, c1, l1, c2, l2, ok)
         Assert.Equal("1 1 3 10 1", String.Join(" ", c1, l1, c2, l2, ok))
+        spg.WksZonUsa("Resumo", c1, l1, c2, l2, ok)
+        Assert.Equal("1 1 2 4 1", String.Join(" ", c1, l1, c2, l2, ok))
         spg.WksVisReg("Resumo", " i")
         spg.WksVisReg(2, "e")
         spg.WksVisReg(1, "V")
