@@ -28,13 +28,8 @@ Namespace Drawing.Printing
             For Each ws As IWorksheet In sheet.Workbook.Worksheets
                 If If(what = SpreadsheetGear.Printing.PrintWhat.ActiveSheet, ws Is sheet, ws.Visible = SheetVisibility.Visible) Then
                     lines.Enqueue({ws.Name})
-                    Dim used As IRange = ws.UsedRange
-                    For r = 0 To used.Row + used.RowCount - 1
-                        Dim texts As New List(Of String)
-                        For c = 0 To used.Column + used.ColumnCount - 1
-                            texts.Add(ws.Cells(r, c).Text)
-                        Next
-                        lines.Enqueue(texts.ToArray())
+                    For Each texts As String() In ws.Texts
+                        lines.Enqueue(texts)
                     Next
                 End If
             Next

@@ -137,15 +137,11 @@ Public Class IWorkbook
     Public Sub SaveAs(ByVal file As String, ByVal format As FileFormat)
         If format = FileFormat.CSV OrElse format = FileFormat.UnicodeText Then
             Dim sep As String = If(format = FileFormat.CSV, ",", vbTab)
-            Dim ws As IWorksheet = ActiveWorksheet, used As IRange = ws.UsedRange
             Dim lines As New List(Of String)
-            For r = 0 To used.Row + used.RowCount - 1
-                Dim texts As New List(Of String)
-                For c = 0 To used.Column + used.ColumnCount - 1
-                    Dim t As String = ws.Cells(r, c).Text
-                    If format = FileFormat.CSV AndAlso t.IndexOfAny({","c, """"c, ControlChars.Lf}) >= 0 Then t = """" & t.Replace("""", """""") & """"
-                    texts.Add(t)
-                Next
+            For Each texts As String() In ActiveWorksheet.Texts
+                If format = FileFormat.CSV Then
+                    texts = texts.Select(Function(t) If(t.IndexOfAny({","c, """"c, ControlChars.Lf}) >= 0, """" & t.Replace("""", """""") & """", t)).ToArray()
+                End If
                 lines.Add(String.Join(sep, texts))
             Next
             IO.File.WriteAllLines(file, lines, If(format = FileFormat.CSV, Text.Encoding.UTF8, Text.Encoding.Unicode))
@@ -249,6 +245,19 @@ Public Class IWorksheet
             Return New IRange(Me, r1, c1, r2, c2)
         End Get
     End Property
+
+    ''' <summary>The cell texts of each row, from A1 to the end of the used range.</summary>
+    Friend Function Texts() As List(Of String())
+        Dim used As IRange = UsedRange, rows As New List(Of String())
+        For r = 0 To used.Row + used.RowCount - 1
+            Dim row(used.Column + used.ColumnCount - 1) As String
+            For c = 0 To row.Length - 1
+                row(c) = Cells(r, c).Text
+            Next
+            rows.Add(row)
+        Next
+        Return rows
+    End Function
 
     Public Sub [Select]()
         Workbook.Book.SetActiveSheet(Index)
