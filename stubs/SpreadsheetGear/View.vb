@@ -313,7 +313,6 @@ Namespace Windows.Forms
             For Each s As IWorksheet In ActiveWorkbook.Worksheets
                 If s.Name = tabs.SelectedTab.Text Then s.Select()
             Next
-            ShowBook()
             Raise(True)
         End Sub
 
