@@ -263,6 +263,18 @@ Namespace Windows.Forms
                     Dim size As Single = 8.25F * info.Zoom / 100
                     If grid.DefaultCellStyle.Font Is Nothing OrElse grid.DefaultCellStyle.Font.Size <> size Then
                         grid.DefaultCellStyle.Font = New System.Drawing.Font(Font.FontFamily, size)
+                        grid.RowHeadersDefaultCellStyle.Font = New System.Drawing.Font(Font.FontFamily, Math.Min(size, 8.25F))
+                    End If
+                    ' Rows and columns scale with the font: under Mono a cell draws no text taller than its row.
+                    Dim high As Integer = Math.Max(2, 22 * info.Zoom \ 100), wide As Integer = Math.Max(5, 100 * info.Zoom \ 100)
+                    If grid.RowTemplate.Height <> high OrElse grid.Rows(rows - 1).Height <> high OrElse grid.Columns(cols - 1).Width <> wide Then
+                        grid.RowTemplate.Height = high
+                        For r = 0 To rows - 1
+                            grid.Rows(r).Height = high
+                        Next
+                        For c = 0 To cols - 1
+                            grid.Columns(c).Width = wide
+                        Next
                     End If
                     Dim a As IRange = ws.Active
                     If a.Row < grid.RowCount AndAlso a.Column < grid.ColumnCount AndAlso

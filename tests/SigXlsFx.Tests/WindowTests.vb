@@ -210,9 +210,12 @@ Public Class WindowTests
     Public Sub W9_W10_zoom_headings_and_gridlines_follow_their_controls()
         Sta(Sub()
                 Dim w As New Win
-                w.Ver.TrbZoom.Value = 150
+                Dim high As Integer = w.Grid.Rows(0).Height, wide As Integer = w.Grid.Columns(0).Width
+                w.Ver.TrbZoom.Value = 300
                 w.Ver.TrbZoom.GetType().GetMethod("OnScroll", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(w.Ver.TrbZoom, {EventArgs.Empty})
-                Assert.Equal({"150%", "150"}, {w.Ver.lbZoom.Text, w.Ver.xlsVis.ActiveWorksheetWindowInfo.Zoom.ToString})
+                Assert.Equal({"300%", "300"}, {w.Ver.lbZoom.Text, w.Ver.xlsVis.ActiveWorksheetWindowInfo.Zoom.ToString})
+                Assert.InRange(w.Grid.Rows(0).Height / high, 2.8, 3.2)
+                Assert.InRange(w.Grid.Columns(0).Width / wide, 2.8, 3.2)
                 Dim tabs As TabControl = w.Ver.xlsVis.Controls.OfType(Of TabControl).First()
                 tabs.SelectedIndex = 1
                 Application.DoEvents()
