@@ -321,7 +321,6 @@ Partial Class SigXls_Ver
         Me.cbFic.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cbFic.FormattingEnabled = True
         Me.cbFic.IntegralHeight = False
-        Me.cbFic.ItemHeight = 13
         Me.cbFic.Location = New System.Drawing.Point(56, 12)
         Me.cbFic.MaxDropDownItems = 25
         Me.cbFic.Name = "cbFic"
