@@ -150,6 +150,7 @@ Public Class IWorkbook
         Dim binary As Boolean = (format = FileFormat.Excel8)
         Dim target As NP.IWorkbook = Book
         If binary <> (TypeOf Book Is NPOI.HSSF.UserModel.HSSFWorkbook) Then target = Converted(binary)
+        If Not binary Then CType(target, NPOI.XSSF.UserModel.XSSFWorkbook).WorkbookType = If(format = FileFormat.OpenXMLWorkbookMacroEnabled, NPOI.XSSF.UserModel.XSSFWorkbookType.XLSM, NPOI.XSSF.UserModel.XSSFWorkbookType.XLSX)
         Try
             target.GetCreationHelper().CreateFormulaEvaluator().EvaluateAll()
         Catch ex As Exception

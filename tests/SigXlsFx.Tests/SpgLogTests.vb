@@ -28,6 +28,12 @@ Public Class SpgLogTests
         Assert.Equal("Caixa" & vbTab & ">100+20", IO.File.ReadAllLines(IO.Path.Combine(dir, "a.txt"), Text.Encoding.Unicode)(1))
         spg.FicRegExe("XML", IO.Path.Combine(dir, "a.xlsx"), ok)
         Assert.Equal(300.0, SpreadsheetGear.Factory.GetWorkbook(IO.Path.Combine(dir, "a.xlsx")).Worksheets(1).Cells(5, 1).Value)
+        Dim types = Function(f As String) New IO.StreamReader(New IO.Compression.ZipArchive(IO.File.OpenRead(IO.Path.Combine(dir, f))).GetEntry("[Content_Types].xml").Open()).ReadToEnd()
+        spg.FicRegExe("XMM", IO.Path.Combine(dir, "a.xlsm"), ok)
+        spg.FicLer(IO.Path.Combine(dir, "a.xlsx"))
+        spg.FicRegExe("XMM", IO.Path.Combine(dir, "b.xlsm"), ok)
+        Dim macro As String = "application/vnd.ms-excel.sheet.macroEnabled.main+xml"
+        Assert.Equal({False, True, True}, {types("a.xlsx").Contains(macro), types("a.xlsm").Contains(macro), types("b.xlsm").Contains(macro)})
         spg.FicRegExe("XLS", IO.Path.Combine(dir, "nada", "a.xls"), ok)
         Assert.Equal(0, ok)
     End Sub
