@@ -267,11 +267,13 @@ Namespace Windows.Forms
                     End If
                     ' Rows and columns scale with the font: under Mono a cell draws no text taller than its row.
                     Dim high As Integer = Math.Max(2, 22 * info.Zoom \ 100), wide As Integer = Math.Max(5, 100 * info.Zoom \ 100)
-                    If grid.RowTemplate.Height <> high OrElse grid.Rows(rows - 1).Height <> high OrElse grid.Columns(cols - 1).Width <> wide Then
+                    If grid.RowTemplate.Height <> high Then
                         grid.RowTemplate.Height = high
                         For r = 0 To rows - 1
                             grid.Rows(r).Height = high
                         Next
+                    End If
+                    If grid.Columns(cols - 1).Width <> wide Then
                         For c = 0 To cols - 1
                             grid.Columns(c).Width = wide
                         Next
