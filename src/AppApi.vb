@@ -117,9 +117,6 @@ Public Class AppApi
             .FxExe(txa)
 
         End With
-        ' The callback object is released after the window runs. RegObCbk must be called again
-        ' before any other callback use.
-        obCbk = Nothing
         xsv = Nothing
     End Sub
 

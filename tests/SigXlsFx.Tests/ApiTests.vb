@@ -29,6 +29,9 @@ Public Class ApiTests
                     api.XlsVer("")
                 End Using
                 Assert.Equal("[EMP] Balancete/Balancete/16", shown)
+                Dim res As Object = Nothing, ok As Object = Nothing
+                api.CalcExp("2*21", res, ok)
+                Assert.Equal({"42", 1}, {res, ok})
             End Sub)
     End Sub
 
