@@ -343,10 +343,9 @@ Public Class SupCmp_Spg
             .GetLock()
             Try
                 row = .ActiveCell.Row
-                ' Only the first ColumnCount columns, counted from column A, are shifted down, and
-                ' cells further right stay in place. For example, a used range C1:E9 has 3
-                ' columns, so A to C move and D and E do not.
-                col = .ActiveWorkbook.ActiveWorksheet.UsedRange.ColumnCount
+                ' The columns from A to the used range's last one are shifted down. For example,
+                ' with a used range C1:E9, A to E move.
+                col = .ActiveWorkbook.ActiveWorksheet.UsedRange.Column + .ActiveWorkbook.ActiveWorksheet.UsedRange.ColumnCount
                 With .ActiveWorkbook
                     With .ActiveWorksheet
                         Dim lop As Integer
@@ -371,7 +370,7 @@ Public Class SupCmp_Spg
             Try
                 row = .ActiveCell.Row
                 ' Same column limit as in WksAddLine, shifting up.
-                col = .ActiveWorkbook.ActiveWorksheet.UsedRange.ColumnCount
+                col = .ActiveWorkbook.ActiveWorksheet.UsedRange.Column + .ActiveWorkbook.ActiveWorksheet.UsedRange.ColumnCount
                 With .ActiveWorkbook
                     With .ActiveWorksheet
                         Dim lop As Integer
@@ -395,8 +394,8 @@ Public Class SupCmp_Spg
             .GetLock()
             Try
                 col = .ActiveCell.Column
-                ' Only the first RowCount rows, counted from row 1, are shifted right.
-                row = .ActiveWorkbook.ActiveWorksheet.UsedRange.RowCount
+                ' The rows from row 1 to the used range's last one are shifted right.
+                row = .ActiveWorkbook.ActiveWorksheet.UsedRange.Row + .ActiveWorkbook.ActiveWorksheet.UsedRange.RowCount
                 With .ActiveWorkbook
                     With .ActiveWorksheet
                         Dim lop As Integer
@@ -421,7 +420,7 @@ Public Class SupCmp_Spg
             Try
                 col = .ActiveCell.Column
                 ' Same row limit as in WksAddCol, shifting left.
-                row = .ActiveWorkbook.ActiveWorksheet.UsedRange.RowCount
+                row = .ActiveWorkbook.ActiveWorksheet.UsedRange.Row + .ActiveWorkbook.ActiveWorksheet.UsedRange.RowCount
                 With .ActiveWorkbook
                     With .ActiveWorksheet
                         Dim lop As Integer
@@ -516,14 +515,20 @@ Public Class SupCmp_Spg
     Public Sub VpoCon(ByVal li, ByVal co, ByRef vop, Optional ByRef tpv = "")
         Dim ok As Integer
         Lck_Exe(ok)
-        Call VpoGrpCon(li, co, vop, tpv)
-        Call Lck_Lib(ok)
+        Try
+            Call VpoGrpCon(li, co, vop, tpv)
+        Finally
+            Call Lck_Lib(ok)
+        End Try
     End Sub
     Public Sub VpoReg(ByVal li, ByVal co, ByRef vop, Optional ByRef ok = 0)
         Dim ret As Integer
         Lck_Exe(ret)
-        Call VpoGrpReg(li, co, vop, ok)
-        Call Lck_Lib(ret)
+        Try
+            Call VpoGrpReg(li, co, vop, ok)
+        Finally
+            Call Lck_Lib(ret)
+        End Try
     End Sub
     ''' <summary>
     ''' Takes no lock itself; VpoCon wraps it with Lck_Exe and Lck_Lib.
@@ -672,17 +677,24 @@ Public Class SupCmp_Spg
                             .Value = val
                         End With
                     End With
+                Catch ex As Exception
+                    ' The last sheet has none after it to keep the entry, as in ConValCell.
                 Finally
                     obVer.ReleaseLock()
                 End Try
             Else
                 ' For a value without the ">" marker, the entry already held at the same position
                 ' on sheet wsIdx + 1 is decoded with opc "S" and written back re-tagged with mode
-                ' "M". When that cell reads as empty, nothing is written.
+                ' "M", a formula as a formula. When that cell reads as empty, nothing is written.
                 Call ConValCell(linha, col, mValOp, 1)
                 If mValOp <> "" Then
                     Call VerValCel(mValOp, mValOp, uRes, vRes, tRes, "S")
-                    Call AddTipMdoCell(mValOp, "E", "M") ' "Expressão", modo "Manual" 
+                    If tRes = 1 Then
+                        mValOp = uRes
+                        Call AddTipMdoCell(mValOp, "F", "M") 'Formula , modo "Manual" 
+                    Else
+                        Call AddTipMdoCell(mValOp, "E", "M") ' "Expressão", modo "Manual" 
+                    End If
                     With obVer
                         Call AcePrp()
                         With .ActiveWorkbook.Worksheets(wsIdx + 1).Cells(linha, col)
@@ -706,6 +718,8 @@ Public Class SupCmp_Spg
                             .Formula = val
                         End With
                     End With
+                Catch ex As Exception
+                    ' The last sheet has none after it to keep the entry, as in ConValCell.
                 Finally
                     obVer.ReleaseLock()
                 End Try
@@ -794,7 +808,7 @@ LfimAED:
     Public Sub VpoGrpRegWks(ByVal li, ByVal co, ByVal wks, ByRef vpo, Optional ByRef ok = 0)
         Dim idx As Integer
         ' wsIdx is swapped for wks during the write and restored afterwards, also when an
-        ' IOException is caught.
+        ' exception is raised.
         idx = wsIdx
         wsIdx = wks
         Dim ern
@@ -813,12 +827,14 @@ LfimAED:
                     End With
                 End With
                 cWks = Nothing
-                .ReleaseLock()
             End With
         Catch ex As System.IO.IOException
             ern = Err.Number
             wsIdx = idx
             num = 0
+        Finally
+            obVer.ReleaseLock()
+            wsIdx = idx
         End Try
         wsIdx = idx
         ok = num
@@ -864,12 +880,14 @@ LfimAED:
                     End With
                 End With
                 cWks = Nothing
-                .ReleaseLock()
             End With
         Catch ex As System.IO.IOException
             ern = Err.Number
             wsIdx = idx
             num = 0
+        Finally
+            obVer.ReleaseLock()
+            wsIdx = idx
         End Try
         wsIdx = idx
         ok = num
