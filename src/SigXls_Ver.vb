@@ -21,6 +21,7 @@ Partial Public Class SigXls_Ver
     'Mod General
     '
     Private ficmod As Boolean
+    Private ficidx As Integer   'Entrada do ficheiro mostrado
 
     Private Sub SigXls_Ver_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         faseIni = 1
@@ -497,10 +498,11 @@ Partial Public Class SigXls_Ver
             If xlsVis.ActiveSheet.Index > 0 Then
                 GetSigFormVal(vvl, vsl, hfo, vfo)
 
+            Else
+                vfo = 0
             End If
-            ' On the first sheet vfo still holds the ValueType read above; on later sheets it
-            ' holds the tip returned through GetSigFormVal, where 1 and 2 select the "em memória"
-            ' texts.
+            ' On the first sheet vfo is 0; on later sheets it holds the tip returned through
+            ' GetSigFormVal, where 1 and 2 select the "em memória" texts.
             If vfo = 0 Then
                 pre = "[" & tp & "] "
                 fx = pre
@@ -695,9 +697,9 @@ Partial Public Class SigXls_Ver
     Private Sub NumZoom()
         With xlsVis
             lbZoom.Text = .ActiveWorksheetWindowInfo.Zoom.ToString & "%"
-            ' TrackBar.Value must lie between the designer's Minimum 50 and Maximum 350; a sheet
-            ' zoom outside that range makes this assignment throw.
-            TrbZoom.Value = .ActiveWorksheetWindowInfo.Zoom
+            ' TrackBar.Value must lie between the designer's Minimum 50 and Maximum 350, so a sheet
+            ' zoom outside that range puts the slider at the nearer end.
+            TrbZoom.Value = Math.Min(Math.Max(.ActiveWorksheetWindowInfo.Zoom, TrbZoom.Minimum), TrbZoom.Maximum)
         End With
     End Sub
     '
@@ -789,6 +791,20 @@ Partial Public Class SigXls_Ver
         En_Comp()
         '
         With obXls
+            If ficmod = True Then
+                resp = MessageBox.Show("Abandonar ?", "Modificado", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation)
+                ' No keeps the loaded workbook, selects its entry again without reloading it and
+                ' shows the tab with the save button.
+                If resp = vbNo Then
+                    RemoveHandler cbFic.SelectedValueChanged, AddressOf cbFic_DropDownClosed
+                    cbFic.SelectedIndex = ficidx
+                    AddHandler cbFic.SelectedValueChanged, AddressOf cbFic_DropDownClosed
+                    tbFxe.SelectedTab = tboDiv
+                    Exit Sub
+                End If
+            End If
+            ficmod = False
+            ficidx = cbFic.SelectedIndex
             ' ret must be 1 for the file to count as existing; otherwise the workbook is reset and
             ' the controls disabled.
             If ret <> 1 Then 'FicExiste
@@ -798,15 +814,6 @@ Partial Public Class SigXls_Ver
                 SbaVer(1, "Ficheiro não existe !")
                 Exit Sub
             End If
-            If ficmod = True Then
-                resp = MessageBox.Show("Abandonar ?", "Modificado", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation)
-                ' No keeps the loaded workbook and shows the tab with the save button.
-                If resp = vbNo Then
-                    tbFxe.SelectedTab = tboDiv
-                    Exit Sub
-                End If
-            End If
-            ficmod = False
             .FicLer(fil, vlF, crs)
             If crs = 0 Then
                 With obApi

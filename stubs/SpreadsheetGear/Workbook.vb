@@ -271,6 +271,14 @@ Public Class IWorksheetWindowInfo
 
     Friend Sub New(ByVal sheet As NP.ISheet)
         Me.sheet = sheet
+        ' The zoom that the file keeps for the sheet (an .xls in its SCL record, &HA0), 100 when it
+        ' keeps none.
+        If TypeOf sheet Is NPOI.HSSF.UserModel.HSSFSheet Then
+            Dim scl = TryCast(CType(sheet, NPOI.HSSF.UserModel.HSSFSheet).Sheet.FindFirstRecordBySid(&HA0S), NPOI.HSSF.Record.SCLRecord)
+            If scl IsNot Nothing Then zoomValue = 100 * scl.Numerator \ scl.Denominator
+        ElseIf CType(sheet, NPOI.XSSF.UserModel.XSSFSheet).GetCTWorksheet().sheetViews IsNot Nothing Then
+            zoomValue = CType(sheet, NPOI.XSSF.UserModel.XSSFSheet).GetCTWorksheet().sheetViews.sheetView(0).zoomScale
+        End If
     End Sub
 
     Public Property Zoom As Integer

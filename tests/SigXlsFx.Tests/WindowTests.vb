@@ -8,7 +8,15 @@ Public Class WindowTests
                 Assert.Equal("Balancete", w.Ver.xlsVis.ActiveSheet.Name)
                 Assert.Equal("Hidden Visible Hidden Visible", String.Join(" ", w.Ver.xlsVis.ActiveWorkbook.Worksheets.Select(Function(s) s.Visible.ToString)))
                 IO.File.Delete(IO.Path.Combine(w.Dir, "MAT", "Modelo.xls"))
-                w.Ver.cbFic.SelectedIndex = 1
+                Type(w, 1, 1, "7")
+                Using d As New Dialogs(Reply(DialogResult.No))
+                    w.Ver.cbFic.SelectedIndex = 1
+                    Assert.Equal({"Modificado"}, d.Titles)
+                End Using
+                Assert.Equal({"[EMP] Balancete", 7.0}, {w.Ver.cbFic.Text, w.Cell(1, 1, 1).Value})
+                Using d As New Dialogs(Reply(DialogResult.Yes))
+                    w.Ver.cbFic.SelectedIndex = 1
+                End Using
                 Assert.Equal(" Ficheiro não existe !", w.Status)
                 Assert.False(w.Ver.xlsVis.Enabled)
                 IO.File.WriteAllText(IO.Path.Combine(w.Dir, "EMP", "Balancete.xls"), "não é um livro")
@@ -74,9 +82,14 @@ Public Class WindowTests
                 Dim w As New Win
                 Type(w, 1, 1, "7")
                 Type(w, 5, 1, "8")
-                Assert.Equal({7.0, 8.0}, {w.Cell(1, 1, 1).Value, w.Cell(1, 5, 1).Value})
+                Type(w, 5, 1, "9")
+                Assert.Equal({7.0, 9.0}, {w.Cell(1, 1, 1).Value, w.Cell(1, 5, 1).Value})
                 Assert.Equal("EXP=100+20|TIP=EXP|MDO=MANUAL", w.Cell(2, 1, 1).Value)
                 Assert.Equal("FORM=B4-B5|TIP=FORM|MDO=MANUAL", w.Cell(2, 5, 1).Value)
+                w.Ver.xlsVis.Controls.OfType(Of TabControl).First().SelectedIndex = 1
+                Type(w, 1, 1, "5")
+                Type(w, 3, 1, "6")
+                Assert.Equal({5.0, 6.0}, {w.Cell(3, 1, 1).Value, w.Cell(3, 3, 1).Value})
                 Using d As New Dialogs(Reply(DialogResult.No))
                     Press(w.Ver.cmFim)
                     Assert.Equal({"Modificado"}, d.Titles)
@@ -227,6 +240,20 @@ Public Class WindowTests
                 Assert.Equal("False True True True", String.Join(" ", sheets(1).WindowInfo.DisplayHeadings, sheets(3).WindowInfo.DisplayGridlines, sheets(0).WindowInfo.DisplayHeadings, sheets(2).WindowInfo.DisplayGridlines))
                 Assert.Equal({False, True}, {w.Grid.RowHeadersVisible, w.Grid.CellBorderStyle = DataGridViewCellBorderStyle.Single})
                 Assert.Equal("Resumo", w.Ver.xlsVis.ActiveSheet.Name)
+                Using d As New Dialogs()
+                    Dim big As New Win(Sub(dir)
+                                           Dim file As String = IO.Path.Combine(dir, "EMP", "Balancete.xls"), book As NPOI.HSSF.UserModel.HSSFWorkbook
+                                           Using fs As New IO.FileStream(file, IO.FileMode.Open)
+                                               book = New NPOI.HSSF.UserModel.HSSFWorkbook(fs)
+                                           End Using
+                                           book.GetSheetAt(1).SetZoom(400)
+                                           Using fs As New IO.FileStream(file, IO.FileMode.Create)
+                                               book.Write(fs)
+                                           End Using
+                                       End Sub)
+                    Assert.Empty(d.Titles)
+                    Assert.Equal({"400%", "350"}, {big.Ver.lbZoom.Text, big.Ver.TrbZoom.Value.ToString})
+                End Using
             End Sub)
     End Sub
 
@@ -244,6 +271,14 @@ Public Class WindowTests
                 Assert.Equal({Nothing, "Conta", "Valor", Nothing, "Caixa"}, {w.Cell(1, 0, 0).Value, w.Cell(1, 0, 1).Value, w.Cell(1, 0, 2).Value, w.Cell(1, 1, 0).Value, w.Cell(1, 1, 1).Value})
                 Press(w.Ver.cmColMen)
                 Assert.Equal({"Conta", "Valor", "Caixa"}, {w.Cell(1, 0, 0).Value, w.Cell(1, 0, 1).Value, w.Cell(1, 1, 0).Value})
+                Press(w.Ver.cmLinMai)
+                Press(w.Ver.cmColMai)
+                Assert.Equal("Dobro", w.Cell(1, 7, 1).Value)
+                w.Pick(2, 1)
+                Press(w.Ver.cmLinMen)
+                Assert.Equal(">2*21", w.Cell(1, 2, 2).Value)
+                Press(w.Ver.cmLinMai)
+                Assert.Equal({Nothing, ">2*21"}, {w.Cell(1, 2, 2).Value, w.Cell(1, 3, 2).Value})
             End Sub)
     End Sub
 
