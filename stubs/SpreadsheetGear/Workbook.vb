@@ -276,8 +276,9 @@ Public Class IWorksheetWindowInfo
         If TypeOf sheet Is NPOI.HSSF.UserModel.HSSFSheet Then
             Dim scl = TryCast(CType(sheet, NPOI.HSSF.UserModel.HSSFSheet).Sheet.FindFirstRecordBySid(&HA0S), NPOI.HSSF.Record.SCLRecord)
             If scl IsNot Nothing Then zoomValue = 100 * scl.Numerator \ scl.Denominator
-        ElseIf CType(sheet, NPOI.XSSF.UserModel.XSSFSheet).GetCTWorksheet().sheetViews IsNot Nothing Then
-            zoomValue = CType(sheet, NPOI.XSSF.UserModel.XSSFSheet).GetCTWorksheet().sheetViews.sheetView(0).zoomScale
+        Else
+            Dim views = CType(sheet, NPOI.XSSF.UserModel.XSSFSheet).GetCTWorksheet().sheetViews
+            If views IsNot Nothing Then zoomValue = views.sheetView(0).zoomScale
         End If
     End Sub
 
