@@ -96,7 +96,7 @@ Partial Public Class SigXls_Ver
         End With
     End Sub
 
-    Private Sub TabPagCom_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbPagXls.Click
+    Private Sub tbPagXls_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbPagXls.Click
 
     End Sub
     '
@@ -164,7 +164,7 @@ Partial Public Class SigXls_Ver
         End With
     End Sub
 
-    Private Sub cmColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmColorLin.Click
+    Private Sub cmColorLin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmColorLin.Click
         With obXls
             ' SelectedItem is a DictionaryEntry held as Object; .Value is late-bound and yields
             ' the SpreadsheetGear color added in PreColorCombBox.
@@ -179,7 +179,7 @@ Partial Public Class SigXls_Ver
 
     End Sub
 
-    Private Sub cmWithCol_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmLinWithCol.Click
+    Private Sub cmLinWithCol_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmLinWithCol.Click
         With obXls
             .LineWthColor()
         End With
@@ -244,10 +244,10 @@ Partial Public Class SigXls_Ver
     End Sub
 
     ''' <summary>
-    ''' Despite its name this handler runs on SelectedValueChanged, so any code that sets
-    ''' cbFic.SelectedIndex (saving a new file, deleting one) also reloads through VerFic.
+    ''' Any code that sets cbFic.SelectedIndex (saving a new file, deleting one) also reloads
+    ''' through VerFic.
     ''' </summary>
-    Private Sub cbFic_DropDownClosed(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbFic.SelectedValueChanged
+    Private Sub cbFic_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbFic.SelectedValueChanged
         VerFic()
         NumZoom()
         GreHeadCheck()
@@ -256,7 +256,7 @@ Partial Public Class SigXls_Ver
     '
     ' Abre ficheiro e mostra valores
     '
-    Private Sub cmFicLer_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmFicLer.Click
+    Private Sub cmFicLer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmFicLer.Click
         SbaVer(1, "Executar ...")
         XLS_Sbv()
         SbaVer(1, "")
@@ -796,9 +796,9 @@ Partial Public Class SigXls_Ver
                 ' No keeps the loaded workbook, selects its entry again without reloading it and
                 ' shows the tab with the save button.
                 If resp = vbNo Then
-                    RemoveHandler cbFic.SelectedValueChanged, AddressOf cbFic_DropDownClosed
+                    RemoveHandler cbFic.SelectedValueChanged, AddressOf cbFic_SelectedValueChanged
                     cbFic.SelectedIndex = ficidx
-                    AddHandler cbFic.SelectedValueChanged, AddressOf cbFic_DropDownClosed
+                    AddHandler cbFic.SelectedValueChanged, AddressOf cbFic_SelectedValueChanged
                     tbFxe.SelectedTab = tboDiv
                     Exit Sub
                 End If
