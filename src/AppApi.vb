@@ -296,23 +296,23 @@ Fim:
         Dim nv, wsu As Integer : wsu = NumCv(wks) : nv = 0
 
         With obXls
-            ' Fills the first row and column and the loop limits. Rows run from lin to ucl and
-            ' columns from col to ulh.
-            .WksZonUsa(wsu, lin, col, ucl, ulh, 0)
+            ' Fills the first column and row and the loop limits. Columns run from col to ucl and
+            ' rows from lin to ulh.
+            .WksZonUsa(wsu, col, lin, ucl, ulh, 0)
             ' AcePrp and AceLib bracket the whole cell loop. Any new exit path must still reach
             ' AceLib.
             .AcePrp(ace)
             .WksUsaPrp(wsu, 0)
-            For ren = lin To ucl
-                For cen = col To ulh
+            For cen = col To ucl
+                For ren = lin To ulh
 
-                    ' The VpoGrp calls take the column before the row.
-                    .VpoGrpCon(cen, ren, vop, var, cmd)
+                    ' The VpoGrp calls take the row before the column.
+                    .VpoGrpCon(ren, cen, vop, var, cmd)
 
                     ' Cells marked "F" are handled by VpoGrpForCon and are never evaluated as
                     ' expressions.
                     If cmd = "F" Then
-                        .VpoGrpForCon(cen, ren, pri, nfr)
+                        .VpoGrpForCon(ren, cen, pri, nfr)
                     Else
 
                         cm1 = Left(vop, 1)
@@ -330,13 +330,13 @@ Fim:
 
                             ' The result is written even when okc is 0. On failure CalcExp
                             ' produces an empty message.
-                            .VpoGrpReg(cen, ren, res, nrg)
+                            .VpoGrpReg(ren, cen, res, nrg)
 
                         End If
                     End If
 
-                Next cen
-            Next ren
+                Next ren
+            Next cen
 
             .AceLib(acl)
 
