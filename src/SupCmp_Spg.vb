@@ -301,11 +301,11 @@ Public Class SupCmp_Spg
     ''' "E" hides the sheet, "I" sets VeryHidden and anything else shows it.
     ''' </summary>
     Public Sub WksVisReg(ByVal wks, ByVal vis)
+        Dim idx As Integer
         Dim ix0 As Integer
-        Dim def As Integer
-        Call Wks_UsaIx0(wks, ix0, def)
+        Call Wks_UsaIx0(wks, idx, ix0)
         ' A sheet name that is not found gives position 0, and the method returns without change.
-        If ix0 < 1 Then Exit Sub
+        If idx < 1 Then Exit Sub
         Dim ern
         Dim num
         Dim tVis As SpreadsheetGear.SheetVisibility
@@ -325,7 +325,7 @@ Public Class SupCmp_Spg
                 Dim cWks As SpreadsheetGear.IWorkbook
                 cWks = .ActiveWorkbook
                 Dim cWsh As SpreadsheetGear.IWorksheet
-                cWsh = cWks.Worksheets(def)
+                cWsh = cWks.Worksheets(ix0)
                 cWsh.Visible = tVis
                 cWsh = Nothing
                 cWks = Nothing
@@ -652,9 +652,9 @@ Public Class SupCmp_Spg
     End Sub
     Public Sub AddFormExpCell(ByVal opc, ByVal linha, ByVal col, ByRef val, Optional ByVal wks = 0)
         Dim vExp As String
-        Dim vRes
-        Dim tRes
         Dim uRes
+        Dim tRes
+        Dim fRes
         Dim mValOp As String
         Dim marca As String
         mValOp = ""
@@ -688,9 +688,9 @@ Public Class SupCmp_Spg
                 ' "M", a formula as a formula. When that cell reads as empty, nothing is written.
                 Call ConValCell(linha, col, mValOp, 1)
                 If mValOp <> "" Then
-                    Call VerValCel(mValOp, mValOp, uRes, vRes, tRes, "S")
+                    Call VerValCel(mValOp, mValOp, fRes, uRes, tRes, "S")
                     If tRes = 1 Then
-                        mValOp = uRes
+                        mValOp = fRes
                         Call AddTipMdoCell(mValOp, "F", "M") 'Formula , modo "Manual" 
                     Else
                         Call AddTipMdoCell(mValOp, "E", "M") ' "Expressão", modo "Manual" 
@@ -930,11 +930,11 @@ LfimAED:
         vVal = vres
     End Sub
     Public Sub VerValCel(ByVal exp, ByRef vVal, ByRef vFor, ByRef uFor, ByRef tipVal, ByVal opc)
+        Dim vCam(0) As Object, nCam As Integer
         Dim vTip(0) As Object, nTip As Integer
         Dim vMdo(0) As Object, nMdo As Integer
-        Dim vVac(0) As Object, nVac As Integer
         Dim vFrm(0) As Object, nFor As Integer
-        nTip = 0 : nMdo = 0 : nVac = 0 : nFor = 0
+        nCam = 0 : nTip = 0 : nMdo = 0 : nFor = 0
         ' An empty entry sets only tipVal = 0; vVal, vFor and uFor keep whatever the caller passed
         ' in.
         If exp = "" Then
@@ -945,30 +945,30 @@ LfimAED:
         ' gives the content, field 2 the type and field 3 the mode, and element 2 of each "="
         ' split is taken as the value. Text without this tagging falls through to the active
         ' cell's own value and formula.
-        Call TxtArrSep("SEP", "|", exp, vTip, nTip)
-        Call TxtArrSep("SEP", "=", vTip(2), vMdo, nMdo)
-        Call TxtArrSep("SEP", "=", vTip(3), vVac, nVac)
-        Call TxtArrSep("SEP", "=", vTip(1), vFrm, nFor)
+        Call TxtArrSep("SEP", "|", exp, vCam, nCam)
+        Call TxtArrSep("SEP", "=", vCam(2), vTip, nTip)
+        Call TxtArrSep("SEP", "=", vCam(3), vMdo, nMdo)
+        Call TxtArrSep("SEP", "=", vCam(1), vFrm, nFor)
         ' With "I" the result is text for display: tipVal is 2 for an expression, 1 for a formula
         ' and 0 otherwise, and uFor is 2 or 1. Any other opc rebuilds the marked input, ">" plus
         ' content or "=" plus content, and gives uFor 0 for an expression.
         If opc = "I" Then
-            If vMdo(2) = "EXP" Then
+            If vTip(2) = "EXP" Then
                 tipVal = 2
-                If vVac(2) = "AUTO" Then
+                If vMdo(2) = "AUTO" Then
                     vVal = vFrm(2) + vbCrLf + "Foi substituida por o valor correspondente."
-                ElseIf vVac(2) = "MANUAL" Then
+                ElseIf vMdo(2) = "MANUAL" Then
                     vVal = vFrm(2) + vbCrLf + "Foi substituida por um valor introduzido manualmente. "
                 Else
                     vVal = vFrm(2)
                 End If
                 uFor = 2
                 vFor = ""
-            ElseIf vMdo(2) = "FORM" Then
+            ElseIf vTip(2) = "FORM" Then
                 tipVal = 1
-                If vVac(2) = "AUTO" Then
+                If vMdo(2) = "AUTO" Then
                     vFor = vFrm(2) + " | Modo : Automático | Tipo : Formula Excel"
-                ElseIf vVac(2) = "MANUAL" Then
+                ElseIf vMdo(2) = "MANUAL" Then
                     vFor = vFrm(2) + vbCrLf + "Foi substituida por um valor introduzido manualmente."
                 Else
                     vFor = vFrm(2)
@@ -981,12 +981,12 @@ LfimAED:
                 vFor = obVer.ActiveCell.Formula
             End If
         Else
-            If vMdo(2) = "EXP" Then
+            If vTip(2) = "EXP" Then
                 tipVal = 2
                 vVal = ">" + vFrm(2)
                 vFor = ""
                 uFor = 0
-            ElseIf vMdo(2) = "FORM" Then
+            ElseIf vTip(2) = "FORM" Then
                 tipVal = 1
                 vFor = "=" + vFrm(2)
                 uFor = 1
