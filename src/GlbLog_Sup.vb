@@ -39,9 +39,7 @@ Public Class GlbLog_Sup
     End Function
 
     Public Function DbgFx(ByRef arg As Object) As Object
-        Dim wsfsc
         '   Function Debug
-        wsfsc = ""
         DbgFx = arg & " - " & TimeOfDay
         Exit Function
         '-----------------------------------------------------------------------|
