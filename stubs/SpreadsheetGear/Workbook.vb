@@ -226,7 +226,7 @@ Public Class IWorksheet
     ''' <summary>Every cell of the sheet; Cells(row, column) is 0-based.</summary>
     Public ReadOnly Property Cells As IRange
         Get
-            Return New IRange(Me, 0, 0, 65535, 255)
+            Return New IRange(Me, 0, 0, NPOI.SS.SpreadsheetVersion.EXCEL97.LastRowIndex, NPOI.SS.SpreadsheetVersion.EXCEL97.LastColumnIndex)
         End Get
     End Property
 
