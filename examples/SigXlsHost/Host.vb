@@ -25,9 +25,9 @@ Public Class HostCbk
     Public Sub Cbk_Fic_SelNum(ByRef nr As Object)
         entries = New List(Of String)
         For Each grp As String In {"EMP", "MAT"}
-            Dim sub_ As String = IO.Path.Combine(dir, grp)
-            If Not IO.Directory.Exists(sub_) Then Continue For
-            Dim files As String() = IO.Directory.GetFiles(sub_, "*.xls")
+            Dim folder As String = IO.Path.Combine(dir, grp)
+            If Not IO.Directory.Exists(folder) Then Continue For
+            Dim files As String() = IO.Directory.GetFiles(folder, "*.xls")
             Array.Sort(files)
             For Each f As String In files
                 entries.Add("[" & grp & "] " & IO.Path.GetFileNameWithoutExtension(f))
