@@ -1,6 +1,6 @@
 Public Class ApiTests
     <Fact>
-    Public Sub J1_ApiVer_gives_the_version_and_name()
+    Public Sub ApiVer_gives_the_version_and_name()
         Dim ver As Object = Nothing, adi As Object = Nothing
         Call New SigXlsFx.AppApi().ApiVer(ver, adi)
         Assert.Matches("^\d+\.\d+\.\d+\.\d+$", CStr(ver))
@@ -8,7 +8,7 @@ Public Class ApiTests
     End Sub
 
     <Fact>
-    Public Sub J4_XlsCmpOk_makes_the_window_and_its_grid()
+    Public Sub XlsCmpOk_makes_the_window_and_its_grid()
         Sta(Sub()
                 Dim ok As Object = 0
                 Call New SigXlsFx.AppApi().XlsCmpOk(ok)
@@ -17,7 +17,7 @@ Public Class ApiTests
     End Sub
 
     <Fact>
-    Public Sub J5_XlsVer_opens_the_window_on_the_host_files_and_returns_when_closed()
+    Public Sub XlsVer_opens_the_window_on_the_host_files_and_returns_when_closed()
         Sta(Sub()
                 Dim api As New SigXlsFx.AppApi, shown As String = Nothing
                 api.RegObCbk(New SigXlsHost.HostCbk(Samples()))
@@ -36,7 +36,7 @@ Public Class ApiTests
     End Sub
 
     <Fact>
-    Public Sub J2_DbgFx_gives_the_text_and_the_time_and_FxIni_FxFim_give_1()
+    Public Sub DbgFx_gives_the_text_and_the_time_and_FxIni_FxFim_give_1()
         For Each ob As Object In {New SigXlsFx.AppApi, New SigXlsFx.GlbLog_Sup, New SigXlsFx.SupCmp_Spg}
             Assert.Matches("^abc - .*\d+:\d\d:\d\d", CStr(ob.DbgFx("abc")))
             Assert.Equal(1, ob.FxIni())
@@ -45,7 +45,7 @@ Public Class ApiTests
     End Sub
 
     <Fact>
-    Public Sub J3_MsgDbg_shows_the_text_titled_DordaTro()
+    Public Sub MsgDbg_shows_the_text_titled_DordaTro()
         Sta(Sub()
                 Using d As New Dialogs(Reply(DialogResult.OK))
                     Call New SigXlsFx.AppApi().MsgDbg("olá")
@@ -55,7 +55,7 @@ Public Class ApiTests
     End Sub
 
     <Fact>
-    Public Sub J6_CalcExp_has_the_host_compute_and_fails_with_no_callback()
+    Public Sub CalcExp_has_the_host_compute_and_fails_with_no_callback()
         Dim api As New SigXlsFx.AppApi, res As Object = Nothing, ok As Object = Nothing
         api.CalcExp("2*21", res, ok)
         Assert.Equal({"", 0}, {res, ok})
@@ -65,7 +65,7 @@ Public Class ApiTests
     End Sub
 
     <Fact>
-    Public Sub J7_PrpCbxFic_lists_the_host_entries_and_selects_the_index()
+    Public Sub PrpCbxFic_lists_the_host_entries_and_selects_the_index()
         Dim api As New SigXlsFx.AppApi, cb As New ComboBox
         api.RegObCbk(New SigXlsHost.HostCbk(Samples()))
         api.PrpCbxFic(cb, 1)
@@ -88,7 +88,7 @@ Public Class ApiTests
     End Class
 
     <Fact>
-    Public Sub J8_file_calls_are_handed_to_the_host()
+    Public Sub File_calls_are_handed_to_the_host()
         Dim dir As String = Samples(), api As New SigXlsFx.AppApi, fic As Object = Nothing
         api.DocPath("[EMP] Balancete", fic)
         Assert.Equal("[EMP] Balancete", fic)
@@ -111,7 +111,7 @@ Public Class ApiTests
     End Sub
 
     <Fact>
-    Public Sub J10_VerExp_gives_the_host_check_or_nothing()
+    Public Sub VerExp_gives_the_host_check_or_nothing()
         Dim api As New SigXlsFx.AppApi, v As Object = "2*21"
         api.RegObCbk(New SigXlsHost.HostCbk(Samples()))
         api.VerExp(v)

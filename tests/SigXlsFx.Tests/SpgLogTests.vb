@@ -12,7 +12,7 @@ Public Class SpgLogTests
     End Function
 
     <Fact>
-    Public Sub S1_FicRegExe_saves_as_xls_and_as_text_formats()
+    Public Sub FicRegExe_saves_as_xls_and_as_text_formats()
         Dim view As SpreadsheetGear.Windows.Forms.WorkbookView = Nothing, spg = Loaded(view), ok As Object = 0
         Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(dir)
@@ -39,7 +39,7 @@ Public Class SpgLogTests
     End Sub
 
     <Fact>
-    Public Sub S2_cells_and_sheets_by_position_and_name()
+    Public Sub Cells_and_sheets_by_position_and_name()
         Dim view As SpreadsheetGear.Windows.Forms.WorkbookView = Nothing, spg = Loaded(view)
         Dim idx As Object = 0, v As Object = Nothing, tpv As Object = Nothing, ok As Object = 0
         spg.WksNomIdx(" resumo", idx)
@@ -78,7 +78,7 @@ Public Class SpgLogTests
     End Sub
 
     <Fact>
-    Public Sub L1_L2_the_log_appends_lines_and_is_deleted()
+    Public Sub The_log_appends_lines_and_is_deleted()
         Dim file As String = IO.Path.GetTempFileName(), log As New SigXlsFx.GlbLog_Sup, ok As Object = 0
         log.RegOpcFic(file)
         log.RtsLtx("início")
@@ -102,7 +102,7 @@ Public Class SpgLogTests
     End Sub
 
     <Fact>
-    Public Sub L1_a_log_held_elsewhere_drops_the_line_without_error()
+    Public Sub A_log_held_elsewhere_drops_the_line_without_error()
         Dim file As String = IO.Path.GetTempFileName(), log As New SigXlsFx.GlbLog_Sup
         log.RegOpcFic(file)
         Using held As New IO.FileStream(file, IO.FileMode.Open, IO.FileAccess.ReadWrite, IO.FileShare.None)

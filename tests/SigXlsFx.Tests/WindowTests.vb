@@ -2,7 +2,7 @@
 Public Class WindowTests
 
     <Fact>
-    Public Sub W1_choosing_an_entry_loads_it_and_reports_missing_and_unreadable_files()
+    Public Sub Choosing_an_entry_loads_it_and_reports_missing_and_unreadable_files()
         Sta(Sub()
                 Dim w As New Win
                 Assert.Equal("Balancete", w.Ver.xlsVis.ActiveSheet.Name)
@@ -34,7 +34,7 @@ Public Class WindowTests
     End Sub
 
     <Fact>
-    Public Sub J9_W2_Ler_valores_computes_the_expressions_and_keeps_them()
+    Public Sub Ler_valores_computes_the_expressions_and_keeps_them()
         Sta(Sub()
                 Dim w As New Win
                 w.Cell(2, 9, 0).Value = ">5+5"
@@ -47,7 +47,7 @@ Public Class WindowTests
     End Sub
 
     <Fact>
-    Public Sub W3_W4_a_cell_shows_its_value_or_the_kept_expression_or_formula_and_Repor_restores_it()
+    Public Sub A_cell_shows_its_value_or_the_kept_expression_or_formula_and_Repor_restores_it()
         Sta(Sub()
                 Dim w As New Win
                 w.Pick(3, 1)
@@ -77,7 +77,7 @@ Public Class WindowTests
     End Sub
 
     <Fact>
-    Public Sub W5_W11_an_edit_keeps_the_old_content_and_closing_asks_Abandonar()
+    Public Sub An_edit_keeps_the_old_content_and_closing_asks_Abandonar()
         Sta(Sub()
                 Dim w As New Win
                 Type(w, 1, 1, "7")
@@ -119,7 +119,7 @@ Public Class WindowTests
     End Function
 
     <Fact>
-    Public Sub W6_Guardar_saves_under_a_new_name_replaces_an_existing_one_or_cancels()
+    Public Sub Guardar_saves_under_a_new_name_replaces_an_existing_one_or_cancels()
         Sta(Sub()
                 Dim w As New Win
                 w.Cell(1, 0, 1).Value = "Nova"
@@ -148,7 +148,7 @@ Public Class WindowTests
     End Sub
 
     <Fact>
-    Public Sub W7_Eliminar_refuses_MAT_deletes_EMP_and_tells_when_none_is_left()
+    Public Sub Eliminar_refuses_MAT_deletes_EMP_and_tells_when_none_is_left()
         Sta(Sub()
                 Dim w As New Win
                 w.Ver.cbFic.SelectedIndex = 1
@@ -186,7 +186,7 @@ Public Class WindowTests
     End Function
 
     <Fact>
-    Public Sub W8_Visualizar_previews_and_Imprimir_prints_the_sheet_or_the_workbook()
+    Public Sub Visualizar_previews_and_Imprimir_prints_the_sheet_or_the_workbook()
         Sta(Sub()
                 Dim w As New Win, pdfs As Integer = PdfsAfter(-1)
                 For Each onlyOne As Boolean In {True, False}
@@ -207,7 +207,7 @@ Public Class WindowTests
     End Sub
 
     <Fact>
-    Public Sub W15_Guardar_como_pdf_prints_to_PDFCreator()
+    Public Sub Guardar_como_pdf_prints_to_PDFCreator()
         Sta(Sub()
                 Dim w As New Win, pdfs As Integer = PdfsAfter(-1)
                 w.Ver.Chk_pdf.Checked = True
@@ -220,7 +220,7 @@ Public Class WindowTests
     End Sub
 
     <Fact>
-    Public Sub W9_W10_zoom_headings_and_gridlines_follow_their_controls()
+    Public Sub Zoom_headings_and_gridlines_follow_their_controls()
         Sta(Sub()
                 Dim w As New Win
                 Dim high As Integer = w.Grid.Rows(0).Height, wide As Integer = w.Grid.Columns(0).Width
@@ -258,7 +258,7 @@ Public Class WindowTests
     End Sub
 
     <Fact>
-    Public Sub W12_rows_and_columns_are_inserted_and_deleted_at_the_active_cell()
+    Public Sub Rows_and_columns_are_inserted_and_deleted_at_the_active_cell()
         Sta(Sub()
                 Dim w As New Win
                 w.Pick(2, 1)
@@ -294,7 +294,7 @@ Public Class WindowTests
     End Function
 
     <Fact>
-    Public Sub W13_borders_and_fill_are_set_removed_and_saved()
+    Public Sub Borders_and_fill_are_set_removed_and_saved()
         Sta(Sub()
                 Dim w As New Win, file As String = IO.Path.Combine(w.Dir, "cores.xls")
                 w.Pick(3, 1)
@@ -314,7 +314,7 @@ Public Class WindowTests
     End Sub
 
     <Fact>
-    Public Sub W14_merge_unmerge_undo_and_redo()
+    Public Sub Merge_unmerge_undo_and_redo()
         Sta(Sub()
                 Dim w As New Win
                 w.Pick(1, 0)
