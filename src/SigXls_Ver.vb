@@ -268,7 +268,7 @@ Partial Public Class SigXls_Ver
         Dim des As String
         Dim tfx As String
         Dim nfx As String = ""
-        Dim tdi As String = ""
+        Dim ide As String = ""
         Dim vfi As String = cbFic.Text
         Dim tip, i As Integer
         Dim ok As Integer
@@ -284,13 +284,13 @@ Partial Public Class SigXls_Ver
             Exit Sub
         End If
         With obApi
-            .Fic_RegUsa(vfi, nfx, tdi, tfx)
+            .Fic_RegUsa(vfi, nfx, ide, tfx)
         End With
         ' Each pass asks for a name; an empty des cancels, an empty vfi after Fic_RegFic ends the
         ' save, and tip 1 means the name already exists.
         Do
             ' des receives the dialog's tdi and tfx its nomfic.
-            GrvVer(tdi, tfx, des)
+            GrvVer(ide, tfx, des)
             If des = "" Then Exit Sub
             With obApi
                 .Fic_RegFic(des, tfx, vfi, tip)
