@@ -445,14 +445,14 @@ Public Class SupCmp_Spg
         nLin = 0
         Dim nCol As Integer
         nCol = 0
-        Dim cWks As Integer
-        cWks = 0
+        Dim nWks As Integer
+        nWks = 0
         tip = 0
         Try
             ' ConPosActCell returns the 0-based active sheet Index, which is passed on to
             ' WksUsaPrp. ConValCell with des = 1 then reads the same cell on the following sheet.
-            Call ConPosActCell(nLin, nCol, cWks)
-            Call WksUsaPrp(cWks)
+            Call ConPosActCell(nLin, nCol, nWks)
+            Call WksUsaPrp(nWks)
             Call ConValCell(nLin, nCol, mValC, 1)
 
             'Validar se é expressão ou fórmula considerando o mValC
