@@ -29,7 +29,7 @@ Partial Public Class SigXls_Ver
         '
         'pag xls
         '
-        tbOpc.SelectTab(0)
+        tbOpc.SelectTab(PagXls)
         '
         cbFic.DropDownHeight = Me.Height - 200
         '
